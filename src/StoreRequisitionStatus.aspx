@@ -1,5 +1,5 @@
 <%@ Page EnableEventValidation="false" Language="VB" AutoEventWireup="false"
-    CodeFile="StoreRequisitionStatus.aspx.vb" Inherits="Indent_StoreRequisitionStatus" %>
+    CodeBehind="StoreRequisitionStatus.aspx.vb" Inherits="Indent_StoreRequisitionStatus" %>
 
 <!DOCTYPE html>
 <html xmlns="http://www.w3.org/1999/xhtml">

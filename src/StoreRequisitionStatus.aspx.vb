@@ -61,7 +61,7 @@ Partial Class Indent_StoreRequisitionStatus
             dtMh = New IndentBLL().GetMultiHospitalList(mc_code, ot_param, "")
 
             For i = 0 To dtMh.Rows.Count - 1
-                StrConv(dtMh.Rows(i)("Mhc_Desc").ToString, VbStrConv.ProperCase)
+                dtMh.Rows(i)("Mhc_Desc") = StrConv(dtMh.Rows(i)("Mhc_Desc").ToString, VbStrConv.ProperCase)
             Next
 
             ddlClinic.DataSource = dtMh
@@ -172,7 +172,7 @@ Partial Class Indent_StoreRequisitionStatus
                 Exit Sub
             End If
             For i = 0 To dtMys.Rows.Count - 1
-                StrConv(dtMys.Rows(i)("OUC_DESC").ToString, VbStrConv.ProperCase)
+                dtMys.Rows(i)("OUC_DESC") = StrConv(dtMys.Rows(i)("OUC_DESC").ToString, VbStrConv.ProperCase)
             Next
 
             ddlOutlet.Visible = True
