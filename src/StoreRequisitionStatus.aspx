@@ -225,6 +225,8 @@
             <Triggers>
                 <asp:PostBackTrigger ControlID="hidden_button" />
                 <asp:PostBackTrigger ControlID="btnWord" />
+                <asp:PostBackTrigger ControlID="MsgButton" />
+                <asp:PostBackTrigger ControlID="imgbtn_excel" />
             </Triggers>
         </asp:UpdatePanel>
 

@@ -191,7 +191,7 @@ Partial Class Indent_StoreRequisitionStatus
         End Try
 
     End Sub
-    Protected Sub imgbtn_excel_Click(sender As Object, e As EventArgs) Handles imgbtn_excel.Click
+    Protected Sub imgbtn_excel_Click(sender As Object, e As EventArgs) Handles imgbtn_excel.Click, MsgButton.Click
         Dim _dt As New DataTable
         Dim _dbBll As New InsuranceBLL
         Dim sb As New StringBuilder()

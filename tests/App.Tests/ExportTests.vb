@@ -1,0 +1,37 @@
+' Jobs 5 to 7: the XLS, Word and posted-list exports, with the hospital's header and the printed user.
+Public Class ExportTests
+    Private Shared Function Export(ByVal response As HttpResponseMessage, ByVal fileName As String) As String
+        Assert.Equal(fileName, response.Content.Headers.ContentDisposition.FileName)
+        Dim content As String = response.Content.ReadAsStringAsync().Result
+        Assert.Contains("<b>CITY HOSPITAL</b><br/>12 Harbour Road<br />555-0100", content)
+        Assert.Matches("Printed User :.*Tester", content)
+        Return content
+    End Function
+
+    Private Shared Function SearchEveryOutlet(ByVal client As HttpClient) As String
+        Return PostText(client, GetText(client, PagePath), "ddlOutlet", "--All--", "imgsearch", "Search")
+    End Function
+
+    <Fact>
+    Public Sub XlsThroughMsgButtonExportsTheCurrentSearch()
+        Dim client As HttpClient = SignIn("U1")
+        Dim content As String = Export(PostBack(client, SearchEveryOutlet(client), "MsgButton", ""), "RequisitionStatus.xls")
+        Assert.Equal({"000102", "000101"}, Rows(content))
+    End Sub
+
+    <Fact>
+    Public Sub WordExportsTheCurrentSearch()
+        Dim client As HttpClient = SignIn("U1")
+        Dim content As String = Export(PostBack(client, SearchEveryOutlet(client), "btnWord", "Word"), "RequisitionStatus.doc")
+        Assert.Equal({"000102", "000101"}, Rows(content))
+    End Sub
+
+    <Fact>
+    Public Sub HiddenButtonExportsThePostedList()
+        Dim client As HttpClient = SignIn("U1")
+        Dim posted As String = "<table><tr><td>Posted row 42</td></tr></table>"
+        Dim content As String = Export(PostBack(client, GetText(client, PagePath), "hidden_button", "", "hdn_value", posted), "PendingPrerequestList.doc")
+        Assert.Contains(posted, content)
+        Assert.Empty(Rows(content))
+    End Sub
+End Class
