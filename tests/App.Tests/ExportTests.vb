@@ -8,22 +8,21 @@ Public Class ExportTests
         Return content
     End Function
 
-    Private Shared Function SearchEveryOutlet(ByVal client As HttpClient) As String
-        Return PostText(client, GetText(client, PagePath), "ddlOutlet", "--All--", "imgsearch", "Search")
-    End Function
+    ' Searches every outlet of the session clinic, then posts the button and checks that the list is exported.
+    Private Shared Sub AssertExportsTheSearch(ByVal button As String, ByVal value As String, ByVal fileName As String)
+        Dim client As HttpClient = SignIn("U1")
+        Dim searched As String = PostText(client, GetText(client, PagePath), "ddlOutlet", "--All--", "imgsearch", "Search")
+        Assert.Equal({"000102", "000101"}, Rows(Export(PostBack(client, searched, button, value), fileName)))
+    End Sub
 
     <Fact>
     Public Sub XlsThroughMsgButtonExportsTheCurrentSearch()
-        Dim client As HttpClient = SignIn("U1")
-        Dim content As String = Export(PostBack(client, SearchEveryOutlet(client), "MsgButton", ""), "RequisitionStatus.xls")
-        Assert.Equal({"000102", "000101"}, Rows(content))
+        AssertExportsTheSearch("MsgButton", "", "RequisitionStatus.xls")
     End Sub
 
     <Fact>
     Public Sub WordExportsTheCurrentSearch()
-        Dim client As HttpClient = SignIn("U1")
-        Dim content As String = Export(PostBack(client, SearchEveryOutlet(client), "btnWord", "Word"), "RequisitionStatus.doc")
-        Assert.Equal({"000102", "000101"}, Rows(content))
+        AssertExportsTheSearch("btnWord", "Word", "RequisitionStatus.doc")
     End Sub
 
     <Fact>
