@@ -28,6 +28,7 @@ events {}
 http {
     include /etc/nginx/mime.types;
     access_log off;
+    log_not_found off;
     client_body_temp_path $run;
     fastcgi_temp_path $run;
     server {
