@@ -10,7 +10,7 @@ Public Class BrowserTests
         options.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync")
         driver = New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
         wait = New WebDriverWait(driver, TimeSpan.FromSeconds(20))
-        driver.Navigate().GoToUrl(BaseUrl & "/stubs/Login.aspx?UserCode=U1&UserName=Tester&HoCode=MH01&IndentOutletCode=OU01")
+        driver.Navigate().GoToUrl(BaseUrl & "/stubs/Login.aspx?" & SignInFields("U1"))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

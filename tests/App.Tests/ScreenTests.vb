@@ -8,7 +8,7 @@ Public Class ScreenTests
         Dim login As String = guard.Headers.Location.OriginalString
         Assert.StartsWith("/stubs/Login.aspx?ReturnUrl=", login)
 
-        Dim back As HttpResponseMessage = client.GetAsync(login & "&UserCode=U1&UserName=Tester&HoCode=MH01&IndentOutletCode=OU01").Result
+        Dim back As HttpResponseMessage = client.GetAsync(login & "&" & SignInFields("U1")).Result
         Assert.Equal(PagePath, back.Headers.Location.OriginalString)
         Assert.Contains("RptrStoreRequestTable", GetText(client, PagePath))
     End Sub

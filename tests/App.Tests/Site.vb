@@ -8,10 +8,14 @@ Public Module Site
         Return New HttpClient(handler) With {.BaseAddress = New Uri(BaseUrl)}
     End Function
 
-    ' Signs in through the stand-in at clinic MH01, outlet OU01; U1 has the ALLOW_MULTICLINIC right, U2 not.
+    ' The stand-in's sign-in fields: clinic MH01, outlet OU01; U1 has the ALLOW_MULTICLINIC right, U2 not.
+    Public Function SignInFields(ByVal userCode As String) As String
+        Return "UserCode=" & userCode & "&UserName=Tester&HoCode=MH01&IndentOutletCode=OU01"
+    End Function
+
     Public Function SignIn(ByVal userCode As String) As HttpClient
         Dim client As HttpClient = NewClient()
-        client.GetAsync("/stubs/Login.aspx?UserCode=" & userCode & "&UserName=Tester&HoCode=MH01&IndentOutletCode=OU01").Result.EnsureSuccessStatusCode()
+        client.GetAsync("/stubs/Login.aspx?" & SignInFields(userCode)).Result.EnsureSuccessStatusCode()
         Return client
     End Function
 
