@@ -46,7 +46,7 @@ Partial Class Indent_StoreRequisitionStatus
             objGenFun.RunScript(Me, "DateShow();", False)
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
-
+            objGenFun.RunScript(Me, "ShowError('Error','Unable to load the page');", True)
         End Try
 
     End Sub
@@ -168,6 +168,7 @@ Partial Class Indent_StoreRequisitionStatus
             ccount = dtMys.Rows.Count
             If ccount = 0 Then
                 ddlOutlet.Enabled = False
+                ddlOutlet.Items.Clear()
                 imgsearch.Focus()
                 Exit Sub
             End If
@@ -257,7 +258,7 @@ Partial Class Indent_StoreRequisitionStatus
             Response.Write("<span style='color:Maroon'><b>" + "Requisition Status" + "</b> " & If(ddlOutlet.SelectedIndex > 0, " ( " & "Outlet : " & ddlOutlet.SelectedItem.Text & " ) ", "") & "<br /></span><br>")
             Response.Charset = ""
             Response.Cache.SetCacheability(HttpCacheability.NoCache)
-            Response.ContentType = "application/vnd.ms-excel"
+            Response.ContentType = "application/msword"
             Me.EnableViewState = False
             Response.Write(sw.ToString())
             Response.Write("<tr>")
@@ -300,7 +301,7 @@ Partial Class Indent_StoreRequisitionStatus
             Response.Write("<span style='color:Maroon'><b>" + "Requisition Status" + "</b><br /></span><br>")
             Response.Charset = ""
             Response.Cache.SetCacheability(HttpCacheability.NoCache)
-            Response.ContentType = "application/vnd.ms-excel"
+            Response.ContentType = "application/msword"
             Me.EnableViewState = False
             Response.Write(sw.ToString())
             Response.Write("<br><span style='color:Purple;'>" & "Date and Time : " + Format(DateTime.Now(), "MMM d yyyy dddd HH:mm:ss") & "</span>")
