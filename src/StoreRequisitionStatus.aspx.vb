@@ -10,15 +10,12 @@ Partial Class Indent_StoreRequisitionStatus
     Inherits System.Web.UI.Page
     Dim objGenFun As New GenFunction
     Dim _dt As New DataTable
-    Dim _dtFetch As New DataTable
     Private strFdate As String
     Private strTdate As String
     Private ccount As String
     Private Fdate As Date
     Private Tdate As Date
     Private ot_mhcode As String
-    Dim _DtList As New DataTable
-    Dim Outlets As New DataTable
     Dim _genFun As New GenFunction
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
@@ -53,7 +50,7 @@ Partial Class Indent_StoreRequisitionStatus
     Public Sub fillcombo()
         Dim ot_param As String
         Try
-            Dim dtMh, dtOu As New DataTable
+            Dim dtMh As New DataTable
             Dim mc_code As String
             Dim i As Integer
             mc_code = ""
@@ -158,7 +155,6 @@ Partial Class Indent_StoreRequisitionStatus
 
         Try
             Dim dtMys As New DataTable
-            Dim dtfillOutlet As New DataTable
             Dim i As Integer
             If MhCode.Length > 0 Then
                 ot_mhcode = MhCode
@@ -197,12 +193,8 @@ Partial Class Indent_StoreRequisitionStatus
         Dim _dbBll As New InsuranceBLL
         Dim sb As New StringBuilder()
         Dim sw As New StringWriter(sb)
-        Dim ltrlText As String
         Dim htw As HtmlTextWriter = New HtmlTextWriter(sw)
         Try
-            ltrlText = hdn_value.Value
-            Dim ltrlt As Literal = New Literal()
-            ltrlt.Text = hdn_value.Value
             RptrStoreRequestTable.RenderControl(htw)
             Response.AppendHeader("content-disposition", "attachment;filename=" + "RequisitionStatus.xls")
 
@@ -241,12 +233,8 @@ Partial Class Indent_StoreRequisitionStatus
         Dim _dbBll As New InsuranceBLL
         Dim sb As New StringBuilder()
         Dim sw As New StringWriter(sb)
-        Dim ltrlText As String
         Dim htw As HtmlTextWriter = New HtmlTextWriter(sw)
         Try
-            ltrlText = hdn_value.Value
-            Dim ltrlt As Literal = New Literal()
-            ltrlt.Text = hdn_value.Value
             RptrStoreRequestTable.RenderControl(htw)
             Response.AppendHeader("content-disposition", "attachment;filename=" + "RequisitionStatus.doc")
 
@@ -283,11 +271,8 @@ Partial Class Indent_StoreRequisitionStatus
         Dim _dbBll As New InsuranceBLL
         Dim sb As New StringBuilder()
         Dim sw As New StringWriter(sb)
-        Dim ltrlText As String
         Dim htw As HtmlTextWriter = New HtmlTextWriter(sw)
         Try
-            ltrlText = hdn_value.Value
-
             Dim ltrlt As Literal = New Literal()
             ltrlt.Text = hdn_value.Value
             ltrlt.RenderControl(htw)
