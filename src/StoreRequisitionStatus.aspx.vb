@@ -16,7 +16,6 @@ Partial Class Indent_StoreRequisitionStatus
     Private Fdate As Date
     Private Tdate As Date
     Private ot_mhcode As String
-    Dim _genFun As New GenFunction
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Try
@@ -42,7 +41,7 @@ Partial Class Indent_StoreRequisitionStatus
             End If
             objGenFun.RunScript(Me, "DateShow();", False)
         Catch ex As Exception
-            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
+            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
             objGenFun.RunScript(Me, "ShowError('Error','Unable to load the page');", True)
         End Try
 
@@ -69,7 +68,7 @@ Partial Class Indent_StoreRequisitionStatus
             ddlClinic.SelectedIndex = 0
             ddlClinic.SelectedValue = Session("HoCode")
         Catch ex As Exception
-            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
+            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
 
         End Try
 
@@ -183,7 +182,7 @@ Partial Class Indent_StoreRequisitionStatus
             ddlOutlet.Focus()
 
         Catch ex As Exception
-            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
+            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
 
         End Try
 
@@ -222,9 +221,7 @@ Partial Class Indent_StoreRequisitionStatus
 
 
         Catch ex As Exception
-            Dim genfn As New GenFunction
-
-            genfn.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
+            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, String.Empty, String.Empty)
 
         End Try
     End Sub
