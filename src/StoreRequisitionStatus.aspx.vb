@@ -12,7 +12,7 @@ Partial Class Indent_StoreRequisitionStatus
     Dim _dt As New DataTable
     Private strFdate As String
     Private strTdate As String
-    Private ccount As String
+    Private outletCount As Integer
     Private Fdate As Date
     Private Tdate As Date
     Private ot_mhcode As String
@@ -21,8 +21,8 @@ Partial Class Indent_StoreRequisitionStatus
         Try
             objGenFun.CheckSession()
             If Not IsPostBack Then
-                txtFDate.Value = Format(Date.Today.Date.AddDays(-7), "dd/MM/yyyy")
-                txtTDate.Value = Format(Date.Today.Date, "dd/MM/yyyy")
+                txtFDate.Value = Format(Date.Today.AddDays(-7), "dd/MM/yyyy")
+                txtTDate.Value = Format(Date.Today, "dd/MM/yyyy")
                 fillComboOutlet(Session("HoCode"))
                 Dim dtCmenu As DataTable = New MenuBLL().GetUserMenuData(Session("HoCode"), Session("UserCode"), Session("UserName"), "IT", "S", "")
 
@@ -111,11 +111,11 @@ Partial Class Indent_StoreRequisitionStatus
 
         If txtFDate.Value = "" Then
 
-            txtFDate.Value = Format(Date.Today.Date.AddDays(-7), "dd/MM/yyyy")
+            txtFDate.Value = Format(Date.Today.AddDays(-7), "dd/MM/yyyy")
         End If
         If txtTDate.Value = "" Then
 
-            txtTDate.Value = Format(Date.Today.Date, "dd/MM/yyyy")
+            txtTDate.Value = Format(Date.Today, "dd/MM/yyyy")
         End If
 
         strFdate = txtFDate.Value
@@ -153,27 +153,27 @@ Partial Class Indent_StoreRequisitionStatus
     Public Sub fillComboOutlet(Optional ByVal MhCode As String = "")
 
         Try
-            Dim dtMys As New DataTable
+            Dim dtOutlets As New DataTable
             Dim i As Integer
             If MhCode.Length > 0 Then
                 ot_mhcode = MhCode
 
             End If
-            dtMys = New IndentBLL().GetOutletList(ot_mhcode, Session("UserCode"), "")
-            ccount = dtMys.Rows.Count
-            If ccount = 0 Then
+            dtOutlets = New IndentBLL().GetOutletList(ot_mhcode, Session("UserCode"), "")
+            outletCount = dtOutlets.Rows.Count
+            If outletCount = 0 Then
                 ddlOutlet.Enabled = False
                 ddlOutlet.Items.Clear()
                 imgsearch.Focus()
                 Exit Sub
             End If
-            For i = 0 To dtMys.Rows.Count - 1
-                dtMys.Rows(i)("OUC_DESC") = StrConv(dtMys.Rows(i)("OUC_DESC").ToString, VbStrConv.ProperCase)
+            For i = 0 To dtOutlets.Rows.Count - 1
+                dtOutlets.Rows(i)("OUC_DESC") = StrConv(dtOutlets.Rows(i)("OUC_DESC").ToString, VbStrConv.ProperCase)
             Next
 
             ddlOutlet.Visible = True
             Span1.Visible = True
-            ddlOutlet.DataSource = dtMys
+            ddlOutlet.DataSource = dtOutlets
             ddlOutlet.DataTextField = "OUC_DESC"
             ddlOutlet.DataValueField = "OU_CODE"
             ddlOutlet.DataBind()
