@@ -1,4 +1,4 @@
-' Jobs 8 to 12 in headless Debian chromium, through chromium-driver, signed in through the stand-in as U1.
+' The browser side, in headless Debian chromium, through chromium-driver, signed in through the stand-in as U1.
 Public Class BrowserTests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-' Jobs 5 to 7: the XLS, Word and posted-list exports, with the hospital's header and the printed user.
+' The XLS, Word and posted-list exports, with the hospital's header and the printed user.
 Public Class ExportTests
     Private Shared Function Export(ByVal response As HttpResponseMessage, ByVal fileName As String) As String
         Assert.Equal(fileName, response.Content.Headers.ContentDisposition.FileName)

@@ -1,4 +1,4 @@
-' Jobs 1 to 4: sign-in guard, opening the screen, search, change of clinic (rows from tests/seed.sql).
+' Sign-in guard, opening the screen, search, change of clinic (rows from tests/seed.sql).
 Public Class ScreenTests
     <Fact>
     Public Sub SignInGuardSendsToSignInPageAndBack()
