@@ -19,9 +19,14 @@ Namespace Cylaza.Mediware.CAS.Domain
             value = Date.ParseExact(text, format, CultureInfo.InvariantCulture)
         End Sub
 
+        ' Requests that log at the same time take turns: the file opens for one writer at a time.
+        Private Shared ReadOnly logLock As New Object
+
         Public Sub AddToLogFile(ByVal message As String, ByVal ex As Exception, ByVal source As String, ByVal details As String)
             Dim line As String = String.Join(" ", Format(Now, "yyyy-MM-dd HH:mm:ss"), message, source, details, ex.ToString())
-            File.AppendAllText(HttpContext.Current.Server.MapPath("~/App_Data/ErrorLog.txt"), line & vbCrLf)
+            SyncLock logLock
+                File.AppendAllText(HttpContext.Current.Server.MapPath("~/App_Data/ErrorLog.txt"), line & vbCrLf)
+            End SyncLock
         End Sub
     End Class
 End Namespace
