@@ -34,7 +34,9 @@ http {
     server {
         listen 127.0.0.1:$PORT;
         root $PWD;
-        location ~* \.(js|css|png|gif)\$ { }
+        # Static files, and the favicon.ico that browsers ask for, stay with nginx: after Mono answers a 404, a later
+        # Response.End can fail to stop its page (an export then carries the page after it).
+        location ~* \.(js|css|png|gif|ico)\$ { }
         location / {
             include /etc/nginx/fastcgi_params;
             fastcgi_param PATH_INFO "";
