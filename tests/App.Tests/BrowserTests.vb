@@ -10,6 +10,8 @@ Public Class BrowserTests
         options.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync")
         driver = New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
         wait = New WebDriverWait(driver, TimeSpan.FromSeconds(20))
+        ' A partial postback can replace the rows while a wait reads them; the wait then reads them again.
+        wait.IgnoreExceptionTypes(GetType(StaleElementReferenceException))
         driver.Navigate().GoToUrl(BaseUrl & "/stubs/Login.aspx?" & SignInFields("U1"))
     End Sub
 
